@@ -90,7 +90,7 @@ Partial Class frmWebScheduler
         Me.tmrMain = New System.Windows.Forms.Timer(Me.components)
         Me.FBD = New System.Windows.Forms.FolderBrowserDialog()
         Me.NotfyIcon = New System.Windows.Forms.NotifyIcon(Me.components)
-        Me.DeviceActivationCodeWebService1 = New eTimeTrackLiteLibrary.DeviceActivationReference.DeviceActivationCodeWebService()
+        Me.DeviceActivationCodeWebService1 = New Global.WebScheduler.DeviceActivationCodeWebService1.DeviceActivationCodeWebService()
         Me.chkSFTP = New System.Windows.Forms.CheckBox()
         Me.GroupBox1.SuspendLayout()
         Me.grpFileUploadOptions.SuspendLayout()
@@ -865,7 +865,7 @@ Partial Class frmWebScheduler
     Friend WithEvents chk_AbsenteeMailForEmployee As System.Windows.Forms.CheckBox
     Friend WithEvents chk_LateEarlyMailEmployee As System.Windows.Forms.CheckBox
 
-    Friend WithEvents DeviceActivationCodeWebService1 As eTimeTrackLiteLibrary.DeviceActivationReference.DeviceActivationCodeWebService
+    Friend WithEvents DeviceActivationCodeWebService1 As Global.WebScheduler.DeviceActivationCodeWebService1.DeviceActivationCodeWebService
     Friend WithEvents chkSFTP As System.Windows.Forms.CheckBox
 
 End Class
