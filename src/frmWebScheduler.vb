@@ -100,6 +100,7 @@ Public Class frmWebScheduler
             dtpRecalculateDate.Value = AppSettings("RecalculatedDateTime")
             drp_FieldSeperartor.Text = AppSettings("FileSeperator")
             drp_FileExtension.Text = AppSettings("FileExtension")
+            chk_IncludeHeader.Checked = AppSettings("IncludeCSVHeader") <> "no"
             txt_FilePrefix.Text = AppSettings("FilePrefix")
             drp_DateFormat.Text = AppSettings("FileDateFormat")
             CustomFormatString = AppSettings("CustomExportFormat")
@@ -449,6 +450,21 @@ Public Class frmWebScheduler
         objConfiguration.Save(ConfigurationSaveMode.Modified)
         ConfigurationManager.RefreshSection("appSettings")
     End Sub
+
+    ''' <summary>
+    ''' The saved settings, read from the exe's config file each time. Mono's RefreshSection does
+    ''' not reload ConfigurationManager.AppSettings, which would keep giving the values of the first
+    ''' read after a Save.
+    ''' </summary>
+    Private Shared ReadOnly Property AppSettings As Specialized.NameValueCollection
+        Get
+            Dim settings As New Specialized.NameValueCollection
+            For Each setting As KeyValueConfigurationElement In ConfigurationManager.OpenExeConfiguration(ConfigurationUserLevel.None).AppSettings.Settings
+                settings(setting.Key) = setting.Value
+            Next
+            Return settings
+        End Get
+    End Property
 
     ''' <summary>
     ''' Invoke runs this on the UI thread because it writes to dtpRecalculateDate. Invoke blocks the
