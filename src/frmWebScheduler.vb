@@ -1138,8 +1138,9 @@ Public Class frmWebScheduler
 
 
             Catch Ex As Exception
-                ' The same rule applies here as for SFTP: file-not-found counts as success.
-                If (Ex.Message.ToLower().Contains("file not found")) Then
+                ' The same rule applies here as for SFTP: file-not-found counts as success. Mono gives the
+                ' server's own text for the 550 reply, where .NET says "file not found".
+                If (Ex.Message.ToLower().Contains("file not found")) OrElse Ex.Message.Contains("(550)") Then
                     MessageBox.Show("FTP connection success.", "Success", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     FTPTesting = "success"
                 Else
