@@ -38,7 +38,8 @@ Friend Module Harness
     ''' Two companies, two departments, a 09:00-18:00 shift and four employees with punches on the
     ''' last three days: E001 on time, E002 20 minutes late, E003 never there, E004 gone 90 minutes
     ''' early. E001 (North) takes the notices of both departments, E003 (South) of Sales, E004 (South)
-    ''' of Works but with an invalid address.
+    ''' of Works but with an invalid address. A stale attendance row of E003 from yesterday is for the
+    ''' run to replace.
     ''' </summary>
     Friend Sub WriteData()
         Dim employees = {(1, "E001", "Alice", 1, 1, "alice@example.com", True), (2, "E002", "Bob", 1, 2, "bob@example.com", False),
@@ -58,6 +59,7 @@ Friend Module Harness
                        <%= From d In noticeDepartments Select <EmployeeDepartments><EmployeeId><%= d.Item1 %></EmployeeId><DepartmentId><%= d.Item2 %></DepartmentId></EmployeeDepartments> %>
                        <%= From day In {Today.AddDays(-2), Today.AddDays(-1), Today}, p In punches, time In {p.Item2, p.Item3}
                            Select <DeviceLogs><EmployeeId><%= p.Item1 %></EmployeeId><LogDate><%= day.ToString("yyyy-MM-dd") & "T" & time & ":00" %></LogDate><DeviceId>1</DeviceId></DeviceLogs> %>
+                       <AttendanceLogs><AttendanceDate><%= Today.AddDays(-1).ToString("yyyy-MM-dd") %></AttendanceDate><EmployeeId>3</EmployeeId><StatusCode>P</StatusCode></AttendanceLogs>
                        <MasterSettings><MemoAbsentSubject>You were absent</MemoAbsentSubject><MemoAbsentText>Please explain your absence.</MemoAbsentText>
                            <MemoLateEarlySubject>Your hours</MemoLateEarlySubject><MemoLateEarlyText>Please keep your hours.</MemoLateEarlyText></MasterSettings>
                    </eTimeTrackLite>

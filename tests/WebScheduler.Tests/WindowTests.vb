@@ -43,6 +43,7 @@ Public Class WindowTests
             form.Chk_SendAbsentNotification.Checked = True
             form.btnResetDateTime.PerformClick()
             Assert.Equal({"Changes Saved."}, window.Messages)
+            Assert.Equal("txt", form.drp_FileExtension.Text)
         End Using
         Assert.Equal("FTP", Setting("IsFTPORFOLDER"))
         Assert.Equal("2026-05-06 00:00", Setting("RecalculatedDateTime"))
