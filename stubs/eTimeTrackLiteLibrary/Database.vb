@@ -45,6 +45,11 @@ Friend Module Database
         Return data.Tables("Employees").Select(filter, "EmployeeId" & sortOrder).Where(Function(row) companyIdList.Contains(CInt(row("CompanyId")))).ToArray()
     End Function
 
+    ''' <summary>Whether the attendance row's date lies from fromDate to toDate, both days included.</summary>
+    Friend Function InWindow(ByVal log As DataRow, ByVal fromDate As Date, ByVal toDate As Date) As Boolean
+        Return CDate(log("AttendanceDate")) >= fromDate.Date AndAlso CDate(log("AttendanceDate")) <= toDate.Date
+    End Function
+
     Friend Function Find(ByVal data As DataSet, ByVal table As String, ByVal key As String, ByVal value As Object) As DataRow
         Return data.Tables(table).Select(key & "=" & value.ToString())(0)
     End Function

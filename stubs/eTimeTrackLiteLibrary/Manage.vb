@@ -83,7 +83,7 @@ Namespace Manage
             Try
                 Dim data = Database.Load()
                 Dim employeeIds = Database.Employees(data, companyIdList, filter, "").Select(Function(row) CInt(row("EmployeeId"))).ToList()
-                For Each row In data.Tables("AttendanceLogs").Select().Where(Function(log) employeeIds.Contains(CInt(log("EmployeeId"))) AndAlso CDate(log("AttendanceDate")) >= fromDate.Date AndAlso CDate(log("AttendanceDate")) <= toDate.Date)
+                For Each row In data.Tables("AttendanceLogs").Select().Where(Function(log) employeeIds.Contains(CInt(log("EmployeeId"))) AndAlso Database.InWindow(log, fromDate, toDate))
                     row.Delete()
                 Next
                 Database.Save(data)
@@ -175,7 +175,7 @@ Namespace Manage
                 table.Columns.Add("ShiftSName")
                 For Each log As DataRow In data.Tables("AttendanceLogs").Rows
                     Dim employee = Database.Find(data, "Employees", "EmployeeId", log("EmployeeId"))
-                    If companyIdList.Contains(CInt(employee("CompanyId"))) AndAlso CDate(log("AttendanceDate")) >= fromDate.Date AndAlso CDate(log("AttendanceDate")) <= toDate.Date Then
+                    If companyIdList.Contains(CInt(employee("CompanyId"))) AndAlso Database.InWindow(log, fromDate, toDate) Then
                         Dim row = table.Rows.Add(log.ItemArray)
                         For Each name In EmployeeColumns
                             row(name) = employee(name)
