@@ -110,9 +110,10 @@ Namespace Manage
             Try
                 Dim data = Database.Load()
                 Dim shift = Database.Find(data, "Shifts", "ShiftId", Database.Find(data, "Employees", "EmployeeId", employeeId)("ShiftId"))
+                Dim employeePunches = data.Tables("DeviceLogs").Select("EmployeeId=" & employeeId, "LogDate")
                 Dim day = fromDate.Date
                 While day <= toDate.Date
-                    Dim punches = data.Tables("DeviceLogs").Select("EmployeeId=" & employeeId).Where(Function(log) CDate(log("LogDate")).Date = day).OrderBy(Function(log) CDate(log("LogDate"))).ToArray()
+                    Dim punches = employeePunches.Where(Function(log) CDate(log("LogDate")).Date = day).ToArray()
                     Dim row = data.Tables("AttendanceLogs").NewRow()
                     row("AttendanceDate") = day
                     row("EmployeeId") = employeeId
