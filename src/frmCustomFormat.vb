@@ -121,8 +121,8 @@ Public Class frmCustomFormat
         strtext = ExistingExportList
 
         ' ExistingExportList must be set before the form loads, because Split is called on it
-        ' directly.
-        separate = strtext.Split(",")
+        ' directly. An empty format gives no names.
+        separate = strtext.Split(New Char() {","c}, StringSplitOptions.RemoveEmptyEntries)
 
         If separate.Count > 0 Then
 

@@ -262,7 +262,7 @@ Public Class frmWebScheduler
         ' Editing of the date and recalculation settings is locked while the scheduler runs.
         btnStart.BackColor = Color.Green
         btnStart.Text = "Started"
-        ' Start is the only place that clears an earlier FTP failure.
+        ' Start, and each run, clear an earlier FTP failure.
         IsErrorOccuredFTPAttLogs = False
         ' An interval of 1 ms makes the first tick, and so the first due check, happen right after
         ' Start instead of 15 minutes later.
@@ -510,6 +510,8 @@ Public Class frmWebScheduler
 
     Public Function RecalculateAttendance() As Boolean
 
+        ' An FTP failure fails this run only, so the next tick retries the upload.
+        IsErrorOccuredFTPAttLogs = False
         Try
 
             Dim RecalculateDate, sDate, TDate As String
@@ -581,6 +583,7 @@ Public Class frmWebScheduler
 
                 Dim ActualAttendanceDate As DateTime = CDate(sDate)
                 While ActualAttendanceDate <= CDate(TDate)
+                    Dim ExportStreamWriter As StreamWriter = Nothing
                     Try
                         ' One output file per attendance date. The filter uses a #yyyy-MM-dd# date
                         ' literal, so it does not depend on the machine's date format.
@@ -598,7 +601,6 @@ Public Class frmWebScheduler
                                     ' With "dd MM yyyy" the name contains spaces.
                                     ExportFolderpath = txt_AttLogPath.Text & "\" & txt_FilePrefix.Text & ActualAttendanceDate.ToString(AssignedDateFormat) & "." & Extension
                                     Dim ExportFileStream As FileStream
-                                    Dim ExportStreamWriter As StreamWriter
 
                                     ' Both branches start from an empty file: a new file is
                                     ' created, or an existing one is truncated. Each run therefore
@@ -746,7 +748,6 @@ Public Class frmWebScheduler
                                     ' under the same name, then uploaded, then deleted.
                                     ExportFolderpath = System.AppDomain.CurrentDomain.BaseDirectory & "\" & txt_FilePrefix.Text & ActualAttendanceDate.ToString(AssignedDateFormat) & "." & Extension
                                     Dim ExportFileStream As FileStream
-                                    Dim ExportStreamWriter As StreamWriter
 
                                     If Not File.Exists(ExportFolderpath) Then
                                         ExportFileStream = New FileStream(ExportFolderpath, FileMode.Append, FileAccess.Write)
@@ -877,8 +878,8 @@ Public Class frmWebScheduler
                                     UploadAttLogsFileOnFTPServer(ExportFolderpath)
 
                                     ' The local copy is removed whether or not the upload
-                                    ' succeeded. A failed upload shows only through the flag and
-                                    ' the message.
+                                    ' succeeded. A failed upload sets the flag, which skips the
+                                    ' later dates and fails the run, and shows the message.
                                     If File.Exists(ExportFolderpath) Then
                                         File.Delete(ExportFolderpath)
                                     End If
@@ -890,7 +891,8 @@ Public Class frmWebScheduler
                         End If
 
                     Catch ex As Exception
-
+                        ' Closing the writer also closes its file, which would otherwise stay open.
+                        If ExportStreamWriter IsNot Nothing Then ExportStreamWriter.Close()
                     End Try
 
                     ' An error on one date is swallowed so the remaining dates still export.
@@ -904,7 +906,7 @@ Public Class frmWebScheduler
 
         End Try
 
-        Return True
+        Return Not IsErrorOccuredFTPAttLogs
 
     End Function
 
@@ -1102,7 +1104,7 @@ Public Class frmWebScheduler
                 Dim ProxyUserName As String
                 Dim ProxyPassword As String
 
-                ProxyServer = txt_ProxyAddress.Text
+                ProxyServer = "http://" & txt_ProxyAddress.Text
                 ProxyUserName = txt_ProxyUserName.Text
                 ProxyPassword = txt_ProxyPassword.Text
 

@@ -39,7 +39,11 @@ Public Class UploadTests
             form.btn_TestFTP.PerformClick()
             form.chkSFTP.Checked = False
             form.btn_TestFTP.PerformClick()
-            Assert.Equal({"FTP connection success.", "FTP connection success."}, window.Messages.Skip(5))
+            ' A proxy address without a scheme, as the upload takes it.
+            form.chk_IsProxyEnable.Checked = True
+            form.txt_ProxyAddress.Text = "127.0.0.1:8888"
+            form.btn_TestFTP.PerformClick()
+            Assert.Equal(Enumerable.Repeat("FTP connection success.", 3), window.Messages.Skip(5))
             form.btnStart.PerformClick()
             Assert.Equal("Started", form.btnStart.Text)
         End Using
@@ -64,6 +68,23 @@ Public Class UploadTests
     <Fact>
     Public Sub RunUploadsTheDayFilesByFtp()
         RunAndCheckTheUpload("FTP", False)
+    End Sub
+
+    <Fact>
+    Public Sub AFailedUploadKeepsTheDateAndTheNextTickUploadsAgain()
+        Dim before = Today.AddDays(-2).ToString("yyyy-MM-dd 00:00")
+        Using window = FtpWindow("scheduler-pass", False, "FtpAttLogsDirectory", "missing", "FilePrefix", "RETRY")
+            window.Form.btn_TestFTP.PerformClick()
+            window.Form.btnStart.PerformClick()
+            Assert.True(window.Pump(Function() window.Messages.Count = 2))
+            Assert.Contains("WebException", window.Messages(1))
+            window.Pump(Function() False, 1)
+            Assert.Equal(before, Setting("RecalculatedDateTime"))
+
+            window.Form.txt_FTPAttLogsDirectory.Text = "daily"
+            window.Form.tmrMain.Interval = 1
+            Assert.True(window.Pump(Function() Setting("RecalculatedDateTime") <> before))
+        End Using
     End Sub
 
     <Fact>

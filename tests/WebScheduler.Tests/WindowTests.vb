@@ -67,11 +67,11 @@ Public Class WindowTests
 
     <Fact>
     Public Sub CustomFormatMovesFieldsSavesThemAndTheFormTakesThemUp()
+        Dim shown As String() = Nothing
+        Dim names = Function(list As ListBox) list.Items.Cast(Of Object).Select(Function(item) CStr(item.Valuename)).ToList()
         UseSettings("CustomExportFormat", "EmployeeCode,EmployeeName,AttendanceDate")
         Using window As New Window()
             Dim counts As New List(Of Integer)
-            Dim shown As String() = Nothing
-            Dim names = Function(list As ListBox) list.Items.Cast(Of Object).Select(Function(item) CStr(item.Valuename)).ToList()
             window.OnCustomFormat = Sub(custom)
                                   custom.lst_exportToCsv.SelectedIndex = 1
                                   custom.btn_Remove.PerformClick()
@@ -98,6 +98,17 @@ Public Class WindowTests
                               End Sub
             window.Form.btnCustomFormat.PerformClick()
             Assert.Equal({"StatusCode", "EmployeeCode"}, shown)
+        End Using
+
+        ' No format saved yet: nothing to export, not one blank field.
+        UseSettings("CustomExportFormat", "")
+        Using window As New Window()
+            window.OnCustomFormat = Sub(custom)
+                                        shown = names(custom.lst_exportToCsv).ToArray()
+                                        custom.Close()
+                                    End Sub
+            window.Form.btnCustomFormat.PerformClick()
+            Assert.Empty(shown)
         End Using
     End Sub
 
