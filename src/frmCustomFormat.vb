@@ -128,8 +128,8 @@ Public Class frmCustomFormat
 
             For index As Int32 = 0 To separate.Count - 1
                 Dim objFieldDetail As New RecordList
-                objFieldDetail.Valuename = separate(index).ToString
-                objFieldDetail.Name = separate(index).ToString
+                objFieldDetail.Valuename = separate(index)
+                objFieldDetail.Name = separate(index)
                 ExportedList.Add(objFieldDetail)
                 objFieldDetail = Nothing
             Next
@@ -142,7 +142,7 @@ Public Class frmCustomFormat
         Dim AllItem As String = ""
 
         For index As Int32 = 0 To lst_exportToCsv.Items.Count - 1
-            AllItem = AllItem + CType(lst_exportToCsv.Items(index), RecordList).Valuename.ToString() + ","
+            AllItem = AllItem + CType(lst_exportToCsv.Items(index), RecordList).Valuename + ","
             ExportedList.Add(lst_exportToCsv.Items(index))
         Next
 

@@ -628,9 +628,9 @@ Public Class frmWebScheduler
                                                 If chk_IncludeHeader.Checked = True Then
                                                     While SeperatorArray.Count > j
                                                         If j = 0 Then
-                                                            ExportName = SeperatorArray(j).ToString()
+                                                            ExportName = SeperatorArray(j)
                                                         Else
-                                                            ExportName = (ExportName + Seprator + SeperatorArray(j).ToString())
+                                                            ExportName = (ExportName + Seprator + SeperatorArray(j))
                                                         End If
                                                         j += 1
                                                     End While
@@ -649,82 +649,82 @@ Public Class frmWebScheduler
                                             ' HH:mm:ss, date-times as yyyy-MM-dd HH:mm, and dates
                                             ' as yyyy-MM-dd. All other columns use their default
                                             ' text.
-                                            If SeperatorArray(j).ToString() = "AttendanceDate" Then
+                                            If SeperatorArray(j) = "AttendanceDate" Then
 
                                                 If j = 0 Then
                                                     ' VB conversion turns the Date into text using the
                                                     ' current culture's short date and leaves out the
                                                     ' time at midnight. Commas are not replaced here.
-                                                    ExportName = CDate(DVdate(i)(SeperatorArray(j).ToString())).Date
+                                                    ExportName = CDate(DVdate(i)(SeperatorArray(j))).Date
                                                 Else
-                                                    ExportName = ExportName & Seprator & CDate(DVdate(i)(SeperatorArray(j).ToString())).Date
+                                                    ExportName = ExportName & Seprator & CDate(DVdate(i)(SeperatorArray(j))).Date
                                                 End If
-                                            ElseIf SeperatorArray(j).ToString() = "InTime" Then
+                                            ElseIf SeperatorArray(j) = "InTime" Then
 
                                                 If j = 0 Then
                                                     ' In the first position, a time whose date is
                                                     ' 1900-01-01 leaves the field empty.
                                                     If CDate(DVdate(i)("Intime")).ToString("yyyy-MM-dd") <> "1900-01-01" Then
-                                                        ExportName = CDate(DVdate(i)(SeperatorArray(j).ToString())).ToString("HH:mm:ss").ToString().Replace(",", " ")
+                                                        ExportName = CDate(DVdate(i)(SeperatorArray(j))).ToString("HH:mm:ss").Replace(",", " ")
                                                     End If
                                                 Else
-                                                    ExportName = ExportName & Seprator & CDate(DVdate(i)(SeperatorArray(j).ToString())).ToString("HH:mm:ss").ToString().Replace(",", " ")
+                                                    ExportName = ExportName & Seprator & CDate(DVdate(i)(SeperatorArray(j))).ToString("HH:mm:ss").Replace(",", " ")
                                                 End If
-                                            ElseIf SeperatorArray(j).ToString() = "OutTime" Then
+                                            ElseIf SeperatorArray(j) = "OutTime" Then
 
                                                 If j = 0 Then
                                                     If CDate(DVdate(i)("OutTime")).ToString("yyyy-MM-dd") <> "1900-01-01" Then
-                                                        ExportName = CDate(DVdate(i)(SeperatorArray(j).ToString())).ToString("HH:mm:ss").ToString().Replace(",", " ")
+                                                        ExportName = CDate(DVdate(i)(SeperatorArray(j))).ToString("HH:mm:ss").Replace(",", " ")
                                                     End If
                                                 Else
-                                                    ExportName = ExportName & Seprator & CDate(DVdate(i)(SeperatorArray(j).ToString())).ToString("HH:mm:ss").ToString().Replace(",", " ")
+                                                    ExportName = ExportName & Seprator & CDate(DVdate(i)(SeperatorArray(j))).ToString("HH:mm:ss").Replace(",", " ")
                                                 End If
-                                            ElseIf SeperatorArray(j).ToString() = "InDateTime" Then
+                                            ElseIf SeperatorArray(j) = "InDateTime" Then
 
                                                 If j = 0 Then
                                                     If CDate(DVdate(i)("Intime")).ToString("yyyy-MM-dd") <> "1900-01-01" Then
-                                                        ExportName = CDate(DVdate(i)(SeperatorArray(j).ToString())).ToString("yyyy-MM-dd HH:mm").ToString().Replace(",", " ")
+                                                        ExportName = CDate(DVdate(i)(SeperatorArray(j))).ToString("yyyy-MM-dd HH:mm").Replace(",", " ")
                                                     End If
                                                 Else
-                                                    ExportName = ExportName & Seprator & CDate(DVdate(i)(SeperatorArray(j).ToString())).ToString("yyyy-MM-dd HH:mm").ToString().Replace(",", " ")
+                                                    ExportName = ExportName & Seprator & CDate(DVdate(i)(SeperatorArray(j))).ToString("yyyy-MM-dd HH:mm").Replace(",", " ")
                                                 End If
 
-                                            ElseIf SeperatorArray(j).ToString() = "InDate" Then
+                                            ElseIf SeperatorArray(j) = "InDate" Then
 
                                                 If j = 0 Then
                                                     If CDate(DVdate(i)("Intime")).ToString("yyyy-MM-dd") <> "1900-01-01" Then
-                                                        ExportName = CDate(DVdate(i)(SeperatorArray(j).ToString())).ToString("yyyy-MM-dd").ToString().Replace(",", " ")
+                                                        ExportName = CDate(DVdate(i)(SeperatorArray(j))).ToString("yyyy-MM-dd").Replace(",", " ")
                                                     End If
                                                 Else
-                                                    ExportName = ExportName & Seprator & CDate(DVdate(i)(SeperatorArray(j).ToString())).ToString("yyyy-MM-dd").ToString().Replace(",", " ")
+                                                    ExportName = ExportName & Seprator & CDate(DVdate(i)(SeperatorArray(j))).ToString("yyyy-MM-dd").Replace(",", " ")
                                                 End If
-                                            ElseIf SeperatorArray(j).ToString() = "OutDateTime" Then
+                                            ElseIf SeperatorArray(j) = "OutDateTime" Then
 
                                                 If j = 0 Then
                                                     If CDate(DVdate(i)("OutTime")).ToString("yyyy-MM-dd") <> "1900-01-01" Then
-                                                        ExportName = CDate(DVdate(i)(SeperatorArray(j).ToString())).ToString("yyyy-MM-dd HH:mm").ToString().Replace(",", " ")
+                                                        ExportName = CDate(DVdate(i)(SeperatorArray(j))).ToString("yyyy-MM-dd HH:mm").Replace(",", " ")
                                                     End If
                                                 Else
-                                                    ExportName = ExportName & Seprator & CDate(DVdate(i)(SeperatorArray(j).ToString())).ToString("yyyy-MM-dd HH:mm").ToString().Replace(",", " ")
+                                                    ExportName = ExportName & Seprator & CDate(DVdate(i)(SeperatorArray(j))).ToString("yyyy-MM-dd HH:mm").Replace(",", " ")
                                                 End If
 
-                                            ElseIf SeperatorArray(j).ToString() = "OutDate" Then
+                                            ElseIf SeperatorArray(j) = "OutDate" Then
 
                                                 If j = 0 Then
                                                     If CDate(DVdate(i)("OutTime")).ToString("yyyy-MM-dd") <> "1900-01-01" Then
-                                                        ExportName = CDate(DVdate(i)(SeperatorArray(j).ToString())).ToString("yyyy-MM-dd").ToString().Replace(",", " ")
+                                                        ExportName = CDate(DVdate(i)(SeperatorArray(j))).ToString("yyyy-MM-dd").Replace(",", " ")
                                                     End If
                                                 Else
-                                                    ExportName = ExportName & Seprator & CDate(DVdate(i)(SeperatorArray(j).ToString())).ToString("yyyy-MM-dd").ToString().Replace(",", " ")
+                                                    ExportName = ExportName & Seprator & CDate(DVdate(i)(SeperatorArray(j))).ToString("yyyy-MM-dd").Replace(",", " ")
                                                 End If
                                             Else
                                                 If j = 0 Then
-                                                    ExportName = DVdate(i)(SeperatorArray(j).ToString()).ToString().Replace(",", " ")
+                                                    ExportName = DVdate(i)(SeperatorArray(j)).ToString().Replace(",", " ")
                                                 Else
                                                     ' Commas inside values become spaces, so a comma
                                                     ' separator still yields the same field count on
                                                     ' every line.
-                                                    ExportName = ExportName & Seprator & DVdate(i)(SeperatorArray(j).ToString()).ToString().Replace(",", " ")
+                                                    ExportName = ExportName & Seprator & DVdate(i)(SeperatorArray(j)).ToString().Replace(",", " ")
                                                 End If
                                             End If
                                             j += 1
@@ -769,9 +769,9 @@ Public Class frmWebScheduler
                                                 If chk_IncludeHeader.Checked = True Then
                                                     While SeperatorArray.Count > j
                                                         If j = 0 Then
-                                                            ExportName = SeperatorArray(j).ToString()
+                                                            ExportName = SeperatorArray(j)
                                                         Else
-                                                            ExportName = (ExportName + Seprator + SeperatorArray(j).ToString())
+                                                            ExportName = (ExportName + Seprator + SeperatorArray(j))
                                                         End If
                                                         j += 1
                                                     End While
@@ -790,75 +790,75 @@ Public Class frmWebScheduler
 
 
                                         While SeperatorArray.Count > j
-                                            If SeperatorArray(j).ToString() = "AttendanceDate" Then
+                                            If SeperatorArray(j) = "AttendanceDate" Then
 
                                                 If j = 0 Then
-                                                    ExportName = CDate(DVdate(i)(SeperatorArray(j).ToString())).Date
+                                                    ExportName = CDate(DVdate(i)(SeperatorArray(j))).Date
                                                 Else
-                                                    ExportName = ExportName & Seprator & CDate(DVdate(i)(SeperatorArray(j).ToString())).Date
+                                                    ExportName = ExportName & Seprator & CDate(DVdate(i)(SeperatorArray(j))).Date
                                                 End If
-                                            ElseIf SeperatorArray(j).ToString() = "InTime" Then
+                                            ElseIf SeperatorArray(j) = "InTime" Then
 
                                                 If j = 0 Then
                                                     If CDate(DVdate(i)("Intime")).ToString("yyyy-MM-dd") <> "1900-01-01" Then
-                                                        ExportName = CDate(DVdate(i)(SeperatorArray(j).ToString())).ToString("HH:mm:ss").ToString().Replace(",", " ")
+                                                        ExportName = CDate(DVdate(i)(SeperatorArray(j))).ToString("HH:mm:ss").Replace(",", " ")
                                                     End If
                                                 Else
-                                                    ExportName = ExportName & Seprator & CDate(DVdate(i)(SeperatorArray(j).ToString())).ToString("HH:mm:ss").ToString().Replace(",", " ")
+                                                    ExportName = ExportName & Seprator & CDate(DVdate(i)(SeperatorArray(j))).ToString("HH:mm:ss").Replace(",", " ")
                                                 End If
-                                            ElseIf SeperatorArray(j).ToString() = "OutTime" Then
+                                            ElseIf SeperatorArray(j) = "OutTime" Then
 
                                                 If j = 0 Then
                                                     If CDate(DVdate(i)("OutTime")).ToString("yyyy-MM-dd") <> "1900-01-01" Then
-                                                        ExportName = CDate(DVdate(i)(SeperatorArray(j).ToString())).ToString("HH:mm:ss").ToString().Replace(",", " ")
+                                                        ExportName = CDate(DVdate(i)(SeperatorArray(j))).ToString("HH:mm:ss").Replace(",", " ")
                                                     End If
                                                 Else
-                                                    ExportName = ExportName & Seprator & CDate(DVdate(i)(SeperatorArray(j).ToString())).ToString("HH:mm:ss").ToString().Replace(",", " ")
+                                                    ExportName = ExportName & Seprator & CDate(DVdate(i)(SeperatorArray(j))).ToString("HH:mm:ss").Replace(",", " ")
                                                 End If
 
-                                            ElseIf SeperatorArray(j).ToString() = "InDateTime" Then
+                                            ElseIf SeperatorArray(j) = "InDateTime" Then
 
                                                 If j = 0 Then
                                                     If CDate(DVdate(i)("Intime")).ToString("yyyy-MM-dd") <> "1900-01-01" Then
-                                                        ExportName = CDate(DVdate(i)(SeperatorArray(j).ToString())).ToString("yyyy-MM-dd HH:mm").ToString().Replace(",", " ")
+                                                        ExportName = CDate(DVdate(i)(SeperatorArray(j))).ToString("yyyy-MM-dd HH:mm").Replace(",", " ")
                                                     End If
                                                 Else
-                                                    ExportName = ExportName & Seprator & CDate(DVdate(i)(SeperatorArray(j).ToString())).ToString("yyyy-MM-dd HH:mm").ToString().Replace(",", " ")
+                                                    ExportName = ExportName & Seprator & CDate(DVdate(i)(SeperatorArray(j))).ToString("yyyy-MM-dd HH:mm").Replace(",", " ")
                                                 End If
 
-                                            ElseIf SeperatorArray(j).ToString() = "InDate" Then
+                                            ElseIf SeperatorArray(j) = "InDate" Then
 
                                                 If j = 0 Then
                                                     If CDate(DVdate(i)("Intime")).ToString("yyyy-MM-dd") <> "1900-01-01" Then
-                                                        ExportName = CDate(DVdate(i)(SeperatorArray(j).ToString())).ToString("yyyy-MM-dd").ToString().Replace(",", " ")
+                                                        ExportName = CDate(DVdate(i)(SeperatorArray(j))).ToString("yyyy-MM-dd").Replace(",", " ")
                                                     End If
                                                 Else
-                                                    ExportName = ExportName & Seprator & CDate(DVdate(i)(SeperatorArray(j).ToString())).ToString("yyyy-MM-dd").ToString().Replace(",", " ")
+                                                    ExportName = ExportName & Seprator & CDate(DVdate(i)(SeperatorArray(j))).ToString("yyyy-MM-dd").Replace(",", " ")
                                                 End If
-                                            ElseIf SeperatorArray(j).ToString() = "OutDateTime" Then
+                                            ElseIf SeperatorArray(j) = "OutDateTime" Then
 
                                                 If j = 0 Then
                                                     If CDate(DVdate(i)("OutTime")).ToString("yyyy-MM-dd") <> "1900-01-01" Then
-                                                        ExportName = CDate(DVdate(i)(SeperatorArray(j).ToString())).ToString("yyyy-MM-dd HH:mm").ToString().Replace(",", " ")
+                                                        ExportName = CDate(DVdate(i)(SeperatorArray(j))).ToString("yyyy-MM-dd HH:mm").Replace(",", " ")
                                                     End If
                                                 Else
-                                                    ExportName = ExportName & Seprator & CDate(DVdate(i)(SeperatorArray(j).ToString())).ToString("yyyy-MM-dd HH:mm").ToString().Replace(",", " ")
+                                                    ExportName = ExportName & Seprator & CDate(DVdate(i)(SeperatorArray(j))).ToString("yyyy-MM-dd HH:mm").Replace(",", " ")
                                                 End If
 
-                                            ElseIf SeperatorArray(j).ToString() = "OutDate" Then
+                                            ElseIf SeperatorArray(j) = "OutDate" Then
 
                                                 If j = 0 Then
                                                     If CDate(DVdate(i)("OutTime")).ToString("yyyy-MM-dd") <> "1900-01-01" Then
-                                                        ExportName = CDate(DVdate(i)(SeperatorArray(j).ToString())).ToString("yyyy-MM-dd").ToString().Replace(",", " ")
+                                                        ExportName = CDate(DVdate(i)(SeperatorArray(j))).ToString("yyyy-MM-dd").Replace(",", " ")
                                                     End If
                                                 Else
-                                                    ExportName = ExportName & Seprator & CDate(DVdate(i)(SeperatorArray(j).ToString())).ToString("yyyy-MM-dd").ToString().Replace(",", " ")
+                                                    ExportName = ExportName & Seprator & CDate(DVdate(i)(SeperatorArray(j))).ToString("yyyy-MM-dd").Replace(",", " ")
                                                 End If
                                             Else
                                                 If j = 0 Then
-                                                    ExportName = DVdate(i)(SeperatorArray(j).ToString()).ToString().Replace(",", " ")
+                                                    ExportName = DVdate(i)(SeperatorArray(j)).ToString().Replace(",", " ")
                                                 Else
-                                                    ExportName = ExportName & Seprator & DVdate(i)(SeperatorArray(j).ToString()).ToString().Replace(",", " ")
+                                                    ExportName = ExportName & Seprator & DVdate(i)(SeperatorArray(j)).ToString().Replace(",", " ")
                                                 End If
                                             End If
                                             j += 1
