@@ -530,7 +530,6 @@ Public Class frmWebScheduler
             Dim nLoopCount As Integer = 0
             Dim objDataSet As DataSet = Nothing
             Dim strFilterExpression As String = ""
-            strFilterExpression = ""
 
             Dim objError As New ErrorObj()
 
@@ -549,10 +548,9 @@ Public Class frmWebScheduler
 
             While (nLoopCount < EmployeeIdList.Count)
 
-                Dim Message As String = ""
                 ' The returned message is not checked, so an employee that fails does not stop the
                 ' others.
-                Message = CalculateAttendenceManagement.CalculateEmployeeAttendance(CInt(EmployeeIdList(nLoopCount)), sDate, TDate, objDataSet, "EmployeeId>0", objCalculateEmployeeAttendanceConnection, True, False)
+                CalculateAttendenceManagement.CalculateEmployeeAttendance(CInt(EmployeeIdList(nLoopCount)), sDate, TDate, objDataSet, "EmployeeId>0", objCalculateEmployeeAttendanceConnection, True, False)
 
                 nLoopCount += 1
                 Application.DoEvents()
@@ -567,7 +565,7 @@ Public Class frmWebScheduler
             ' date is then skipped and the loop moves on to the next date.
             SeperatorArray = CustomFormatString.Split(",")
 
-            Dim ExportName, EmailFormatName As String
+            Dim ExportName As String
             objError = New ErrorObj()
             Dim DVMechineAttendanceLogs As New DataView()
             AttendenceManagement.GetEmployeeAttendenceDetails(sDate, TDate, DVMechineAttendanceLogs, objLoginUser.CompanyIdList, "EmployeeId>0", objLoginUser.AccessInvisible, objError)
@@ -618,8 +616,6 @@ Public Class frmWebScheduler
                                     While DVdate.Count > i
                                         ExportName = ""
                                         Dim j As Integer = 0
-
-                                        EmailFormatName = ""
                                         ' The header is written once, before the first row, and
                                         ' only for csv with the header box ticked. Its fields are
                                         ' the format names joined with the chosen separator.
@@ -637,8 +633,7 @@ Public Class frmWebScheduler
                                                 End If
                                             End If
                                             If ExportName <> "" Then
-                                                EmailFormatName = ExportName
-                                                ExportStreamWriter.WriteLine(EmailFormatName)
+                                                ExportStreamWriter.WriteLine(ExportName)
 
                                             End If
                                         End If
@@ -731,8 +726,7 @@ Public Class frmWebScheduler
 
                                         End While
 
-                                        EmailFormatName = ExportName
-                                        ExportStreamWriter.WriteLine(EmailFormatName)
+                                        ExportStreamWriter.WriteLine(ExportName)
 
                                         i += 1
 
@@ -762,8 +756,6 @@ Public Class frmWebScheduler
                                     While DVdate.Count > i
                                         ExportName = ""
                                         Dim j As Integer = 0
-
-                                        EmailFormatName = ""
                                         If i = 0 Then
                                             If Extension = "csv" Then
                                                 If chk_IncludeHeader.Checked = True Then
@@ -779,8 +771,7 @@ Public Class frmWebScheduler
                                             End If
 
                                             If ExportName <> "" Then
-                                                EmailFormatName = ExportName
-                                                ExportStreamWriter.WriteLine(EmailFormatName)
+                                                ExportStreamWriter.WriteLine(ExportName)
 
                                             End If
 
@@ -865,8 +856,7 @@ Public Class frmWebScheduler
 
                                         End While
 
-                                        EmailFormatName = ExportName
-                                        ExportStreamWriter.WriteLine(EmailFormatName)
+                                        ExportStreamWriter.WriteLine(ExportName)
 
                                         i += 1
                                     End While
@@ -1031,9 +1021,6 @@ Public Class frmWebScheduler
         If chkSFTP.Checked = True Then
 
             Try
-                ' test.txt is used only for its name, to form a path to probe. The file need not
-                ' exist.
-                Dim objFileInfo As New FileInfo("test.txt")
                 Dim port = 22
 
                 Dim proxy As String
@@ -1116,6 +1103,8 @@ Public Class frmWebScheduler
 
 
             Try
+                ' test.txt is used only for its name, to form a path to probe. The file need not
+                ' exist.
                 Dim objFileInfo As New FileInfo("test.txt")
 
                 Dim FTPAttLogsDirectory As String
@@ -1129,10 +1118,6 @@ Public Class frmWebScheduler
                 ' is closed at once.
                 str = client.OpenRead(uploadurl)
                 str.Close()
-
-                Dim bIsBusy As Boolean
-
-                bIsBusy = client.IsBusy
 
 
                 MessageBox.Show("FTP connection success.", "Success", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -1276,14 +1261,12 @@ Public Class frmWebScheduler
             CompanyCount += 1
         End While
 
-        Dim objDataSet As DataSet = Nothing
         Dim strFilterExpression As String = GenerateFilterExpression(arrCompanyList, arrDepartmentList)
 
         While (nLoopCount < EmployeeIdList.Count)
 
             Dim Employeeid = EmployeeIdList(nLoopCount)
             Dim objEmployee As New Employee()
-            Dim Message As String = ""
             objEmployee.EmployeeId = CInt(Employeeid)
 
             Error_OBJ = New ErrorObj()
@@ -1478,7 +1461,7 @@ Public Class frmWebScheduler
                                                             ' The returned text is ignored and exceptions are
                                                             ' swallowed, so a failed mail does not stop the
                                                             ' others.
-                                                            Dim msg As String = MailManagement.Sendmail(mailArray, "Absentees Notification", EmailFormatName, True, False)
+                                                            MailManagement.Sendmail(mailArray, "Absentees Notification", EmailFormatName, True, False)
                                                             ' Only one pair can match, so the loop stops after
                                                             ' sending. A pair with no recipients sends nothing.
                                                             Exit For
@@ -1490,7 +1473,7 @@ Public Class frmWebScheduler
                                                 Else
                                                     Try
                                                         If Chk_SendLateEarlyNotification.Checked Then
-                                                            Dim msg As String = MailManagement.Sendmail(mailArray, "Early Going/Late Coming Notification", EmailFormatName, True, False)
+                                                            MailManagement.Sendmail(mailArray, "Early Going/Late Coming Notification", EmailFormatName, True, False)
                                                             Exit For
                                                         End If
 
@@ -1600,7 +1583,7 @@ Public Class frmWebScheduler
                                     If IsAbsent Then
                                         Try
                                             If chk_AbsenteeMailForEmployee.Checked Then
-                                                Dim msg As String = MailManagement.Sendmail(Email, ObjMasterSettings.MemoAbsentSubject, EmailFormatName, True, False)
+                                                MailManagement.Sendmail(Email, ObjMasterSettings.MemoAbsentSubject, EmailFormatName, True, False)
                                             End If
                                         Catch ex As Exception
 
@@ -1608,7 +1591,7 @@ Public Class frmWebScheduler
                                     Else
                                         Try
                                             If chk_LateEarlyMailEmployee.Checked Then
-                                                Dim msg As String = MailManagement.Sendmail(Email, ObjMasterSettings.MemoLateEarlySubject, EmailFormatName, True, False)
+                                                MailManagement.Sendmail(Email, ObjMasterSettings.MemoLateEarlySubject, EmailFormatName, True, False)
                                             End If
                                         Catch ex As Exception
 
