@@ -559,13 +559,13 @@ Public Class frmWebScheduler
             CalculateAttendenceManagement.CloseCalculateEmployeeAttendanceConnection(objCalculateEmployeeAttendanceConnection)
 
 
-            Dim SeperatorArray() As String
+            Dim ColumnNames() As String
             ' CustomFormatString is a comma-separated list of column names. Each name is both the
             ' header text and the DataView column read for every row. An unknown name throws; that
             ' date is then skipped and the loop moves on to the next date.
-            SeperatorArray = CustomFormatString.Split(",")
+            ColumnNames = CustomFormatString.Split(",")
 
-            Dim ExportName As String
+            Dim ExportLine As String
             objError = New ErrorObj()
             Dim DVMechineAttendanceLogs As New DataView()
             AttendenceManagement.GetEmployeeAttendenceDetails(sDate, TDate, DVMechineAttendanceLogs, objLoginUser.CompanyIdList, "EmployeeId>0", objLoginUser.AccessInvisible, objError)
@@ -614,7 +614,7 @@ Public Class frmWebScheduler
                                     End If
 
                                     While DVdate.Count > i
-                                        ExportName = ""
+                                        ExportLine = ""
                                         Dim j As Integer = 0
                                         ' The header is written once, before the first row, and
                                         ' only for csv with the header box ticked. Its fields are
@@ -622,111 +622,111 @@ Public Class frmWebScheduler
                                         If i = 0 Then
                                             If Extension = "csv" Then
                                                 If chk_IncludeHeader.Checked = True Then
-                                                    While SeperatorArray.Count > j
+                                                    While ColumnNames.Count > j
                                                         If j = 0 Then
-                                                            ExportName = SeperatorArray(j)
+                                                            ExportLine = ColumnNames(j)
                                                         Else
-                                                            ExportName = (ExportName + Seprator + SeperatorArray(j))
+                                                            ExportLine = (ExportLine + Seprator + ColumnNames(j))
                                                         End If
                                                         j += 1
                                                     End While
                                                 End If
                                             End If
-                                            If ExportName <> "" Then
-                                                ExportStreamWriter.WriteLine(ExportName)
+                                            If ExportLine <> "" Then
+                                                ExportStreamWriter.WriteLine(ExportLine)
 
                                             End If
                                         End If
-                                        ExportName = ""
+                                        ExportLine = ""
                                         j = 0
-                                        While SeperatorArray.Count > j
+                                        While ColumnNames.Count > j
                                             ' The named columns below get fixed formats: times as
                                             ' HH:mm:ss, date-times as yyyy-MM-dd HH:mm, and dates
                                             ' as yyyy-MM-dd. All other columns use their default
                                             ' text.
-                                            If SeperatorArray(j) = "AttendanceDate" Then
+                                            If ColumnNames(j) = "AttendanceDate" Then
 
                                                 If j = 0 Then
                                                     ' VB conversion turns the Date into text using the
                                                     ' current culture's short date and leaves out the
                                                     ' time at midnight. Commas are not replaced here.
-                                                    ExportName = CDate(DVdate(i)(SeperatorArray(j))).Date
+                                                    ExportLine = CDate(DVdate(i)(ColumnNames(j))).Date
                                                 Else
-                                                    ExportName = ExportName & Seprator & CDate(DVdate(i)(SeperatorArray(j))).Date
+                                                    ExportLine = ExportLine & Seprator & CDate(DVdate(i)(ColumnNames(j))).Date
                                                 End If
-                                            ElseIf SeperatorArray(j) = "InTime" Then
+                                            ElseIf ColumnNames(j) = "InTime" Then
 
                                                 If j = 0 Then
                                                     ' In the first position, a time whose date is
                                                     ' 1900-01-01 leaves the field empty.
                                                     If CDate(DVdate(i)("Intime")).ToString("yyyy-MM-dd") <> "1900-01-01" Then
-                                                        ExportName = CDate(DVdate(i)(SeperatorArray(j))).ToString("HH:mm:ss").Replace(",", " ")
+                                                        ExportLine = CDate(DVdate(i)(ColumnNames(j))).ToString("HH:mm:ss").Replace(",", " ")
                                                     End If
                                                 Else
-                                                    ExportName = ExportName & Seprator & CDate(DVdate(i)(SeperatorArray(j))).ToString("HH:mm:ss").Replace(",", " ")
+                                                    ExportLine = ExportLine & Seprator & CDate(DVdate(i)(ColumnNames(j))).ToString("HH:mm:ss").Replace(",", " ")
                                                 End If
-                                            ElseIf SeperatorArray(j) = "OutTime" Then
+                                            ElseIf ColumnNames(j) = "OutTime" Then
 
                                                 If j = 0 Then
                                                     If CDate(DVdate(i)("OutTime")).ToString("yyyy-MM-dd") <> "1900-01-01" Then
-                                                        ExportName = CDate(DVdate(i)(SeperatorArray(j))).ToString("HH:mm:ss").Replace(",", " ")
+                                                        ExportLine = CDate(DVdate(i)(ColumnNames(j))).ToString("HH:mm:ss").Replace(",", " ")
                                                     End If
                                                 Else
-                                                    ExportName = ExportName & Seprator & CDate(DVdate(i)(SeperatorArray(j))).ToString("HH:mm:ss").Replace(",", " ")
+                                                    ExportLine = ExportLine & Seprator & CDate(DVdate(i)(ColumnNames(j))).ToString("HH:mm:ss").Replace(",", " ")
                                                 End If
-                                            ElseIf SeperatorArray(j) = "InDateTime" Then
+                                            ElseIf ColumnNames(j) = "InDateTime" Then
 
                                                 If j = 0 Then
                                                     If CDate(DVdate(i)("Intime")).ToString("yyyy-MM-dd") <> "1900-01-01" Then
-                                                        ExportName = CDate(DVdate(i)(SeperatorArray(j))).ToString("yyyy-MM-dd HH:mm").Replace(",", " ")
+                                                        ExportLine = CDate(DVdate(i)(ColumnNames(j))).ToString("yyyy-MM-dd HH:mm").Replace(",", " ")
                                                     End If
                                                 Else
-                                                    ExportName = ExportName & Seprator & CDate(DVdate(i)(SeperatorArray(j))).ToString("yyyy-MM-dd HH:mm").Replace(",", " ")
+                                                    ExportLine = ExportLine & Seprator & CDate(DVdate(i)(ColumnNames(j))).ToString("yyyy-MM-dd HH:mm").Replace(",", " ")
                                                 End If
 
-                                            ElseIf SeperatorArray(j) = "InDate" Then
+                                            ElseIf ColumnNames(j) = "InDate" Then
 
                                                 If j = 0 Then
                                                     If CDate(DVdate(i)("Intime")).ToString("yyyy-MM-dd") <> "1900-01-01" Then
-                                                        ExportName = CDate(DVdate(i)(SeperatorArray(j))).ToString("yyyy-MM-dd").Replace(",", " ")
+                                                        ExportLine = CDate(DVdate(i)(ColumnNames(j))).ToString("yyyy-MM-dd").Replace(",", " ")
                                                     End If
                                                 Else
-                                                    ExportName = ExportName & Seprator & CDate(DVdate(i)(SeperatorArray(j))).ToString("yyyy-MM-dd").Replace(",", " ")
+                                                    ExportLine = ExportLine & Seprator & CDate(DVdate(i)(ColumnNames(j))).ToString("yyyy-MM-dd").Replace(",", " ")
                                                 End If
-                                            ElseIf SeperatorArray(j) = "OutDateTime" Then
+                                            ElseIf ColumnNames(j) = "OutDateTime" Then
 
                                                 If j = 0 Then
                                                     If CDate(DVdate(i)("OutTime")).ToString("yyyy-MM-dd") <> "1900-01-01" Then
-                                                        ExportName = CDate(DVdate(i)(SeperatorArray(j))).ToString("yyyy-MM-dd HH:mm").Replace(",", " ")
+                                                        ExportLine = CDate(DVdate(i)(ColumnNames(j))).ToString("yyyy-MM-dd HH:mm").Replace(",", " ")
                                                     End If
                                                 Else
-                                                    ExportName = ExportName & Seprator & CDate(DVdate(i)(SeperatorArray(j))).ToString("yyyy-MM-dd HH:mm").Replace(",", " ")
+                                                    ExportLine = ExportLine & Seprator & CDate(DVdate(i)(ColumnNames(j))).ToString("yyyy-MM-dd HH:mm").Replace(",", " ")
                                                 End If
 
-                                            ElseIf SeperatorArray(j) = "OutDate" Then
+                                            ElseIf ColumnNames(j) = "OutDate" Then
 
                                                 If j = 0 Then
                                                     If CDate(DVdate(i)("OutTime")).ToString("yyyy-MM-dd") <> "1900-01-01" Then
-                                                        ExportName = CDate(DVdate(i)(SeperatorArray(j))).ToString("yyyy-MM-dd").Replace(",", " ")
+                                                        ExportLine = CDate(DVdate(i)(ColumnNames(j))).ToString("yyyy-MM-dd").Replace(",", " ")
                                                     End If
                                                 Else
-                                                    ExportName = ExportName & Seprator & CDate(DVdate(i)(SeperatorArray(j))).ToString("yyyy-MM-dd").Replace(",", " ")
+                                                    ExportLine = ExportLine & Seprator & CDate(DVdate(i)(ColumnNames(j))).ToString("yyyy-MM-dd").Replace(",", " ")
                                                 End If
                                             Else
                                                 If j = 0 Then
-                                                    ExportName = DVdate(i)(SeperatorArray(j)).ToString().Replace(",", " ")
+                                                    ExportLine = DVdate(i)(ColumnNames(j)).ToString().Replace(",", " ")
                                                 Else
                                                     ' Commas inside values become spaces, so a comma
                                                     ' separator still yields the same field count on
                                                     ' every line.
-                                                    ExportName = ExportName & Seprator & DVdate(i)(SeperatorArray(j)).ToString().Replace(",", " ")
+                                                    ExportLine = ExportLine & Seprator & DVdate(i)(ColumnNames(j)).ToString().Replace(",", " ")
                                                 End If
                                             End If
                                             j += 1
 
                                         End While
 
-                                        ExportStreamWriter.WriteLine(ExportName)
+                                        ExportStreamWriter.WriteLine(ExportLine)
 
                                         i += 1
 
@@ -754,109 +754,109 @@ Public Class frmWebScheduler
                                     End If
 
                                     While DVdate.Count > i
-                                        ExportName = ""
+                                        ExportLine = ""
                                         Dim j As Integer = 0
                                         If i = 0 Then
                                             If Extension = "csv" Then
                                                 If chk_IncludeHeader.Checked = True Then
-                                                    While SeperatorArray.Count > j
+                                                    While ColumnNames.Count > j
                                                         If j = 0 Then
-                                                            ExportName = SeperatorArray(j)
+                                                            ExportLine = ColumnNames(j)
                                                         Else
-                                                            ExportName = (ExportName + Seprator + SeperatorArray(j))
+                                                            ExportLine = (ExportLine + Seprator + ColumnNames(j))
                                                         End If
                                                         j += 1
                                                     End While
                                                 End If
                                             End If
 
-                                            If ExportName <> "" Then
-                                                ExportStreamWriter.WriteLine(ExportName)
+                                            If ExportLine <> "" Then
+                                                ExportStreamWriter.WriteLine(ExportLine)
 
                                             End If
 
                                         End If
-                                        ExportName = ""
+                                        ExportLine = ""
                                         j = 0
 
 
-                                        While SeperatorArray.Count > j
-                                            If SeperatorArray(j) = "AttendanceDate" Then
+                                        While ColumnNames.Count > j
+                                            If ColumnNames(j) = "AttendanceDate" Then
 
                                                 If j = 0 Then
-                                                    ExportName = CDate(DVdate(i)(SeperatorArray(j))).Date
+                                                    ExportLine = CDate(DVdate(i)(ColumnNames(j))).Date
                                                 Else
-                                                    ExportName = ExportName & Seprator & CDate(DVdate(i)(SeperatorArray(j))).Date
+                                                    ExportLine = ExportLine & Seprator & CDate(DVdate(i)(ColumnNames(j))).Date
                                                 End If
-                                            ElseIf SeperatorArray(j) = "InTime" Then
+                                            ElseIf ColumnNames(j) = "InTime" Then
 
                                                 If j = 0 Then
                                                     If CDate(DVdate(i)("Intime")).ToString("yyyy-MM-dd") <> "1900-01-01" Then
-                                                        ExportName = CDate(DVdate(i)(SeperatorArray(j))).ToString("HH:mm:ss").Replace(",", " ")
+                                                        ExportLine = CDate(DVdate(i)(ColumnNames(j))).ToString("HH:mm:ss").Replace(",", " ")
                                                     End If
                                                 Else
-                                                    ExportName = ExportName & Seprator & CDate(DVdate(i)(SeperatorArray(j))).ToString("HH:mm:ss").Replace(",", " ")
+                                                    ExportLine = ExportLine & Seprator & CDate(DVdate(i)(ColumnNames(j))).ToString("HH:mm:ss").Replace(",", " ")
                                                 End If
-                                            ElseIf SeperatorArray(j) = "OutTime" Then
+                                            ElseIf ColumnNames(j) = "OutTime" Then
 
                                                 If j = 0 Then
                                                     If CDate(DVdate(i)("OutTime")).ToString("yyyy-MM-dd") <> "1900-01-01" Then
-                                                        ExportName = CDate(DVdate(i)(SeperatorArray(j))).ToString("HH:mm:ss").Replace(",", " ")
+                                                        ExportLine = CDate(DVdate(i)(ColumnNames(j))).ToString("HH:mm:ss").Replace(",", " ")
                                                     End If
                                                 Else
-                                                    ExportName = ExportName & Seprator & CDate(DVdate(i)(SeperatorArray(j))).ToString("HH:mm:ss").Replace(",", " ")
+                                                    ExportLine = ExportLine & Seprator & CDate(DVdate(i)(ColumnNames(j))).ToString("HH:mm:ss").Replace(",", " ")
                                                 End If
 
-                                            ElseIf SeperatorArray(j) = "InDateTime" Then
+                                            ElseIf ColumnNames(j) = "InDateTime" Then
 
                                                 If j = 0 Then
                                                     If CDate(DVdate(i)("Intime")).ToString("yyyy-MM-dd") <> "1900-01-01" Then
-                                                        ExportName = CDate(DVdate(i)(SeperatorArray(j))).ToString("yyyy-MM-dd HH:mm").Replace(",", " ")
+                                                        ExportLine = CDate(DVdate(i)(ColumnNames(j))).ToString("yyyy-MM-dd HH:mm").Replace(",", " ")
                                                     End If
                                                 Else
-                                                    ExportName = ExportName & Seprator & CDate(DVdate(i)(SeperatorArray(j))).ToString("yyyy-MM-dd HH:mm").Replace(",", " ")
+                                                    ExportLine = ExportLine & Seprator & CDate(DVdate(i)(ColumnNames(j))).ToString("yyyy-MM-dd HH:mm").Replace(",", " ")
                                                 End If
 
-                                            ElseIf SeperatorArray(j) = "InDate" Then
+                                            ElseIf ColumnNames(j) = "InDate" Then
 
                                                 If j = 0 Then
                                                     If CDate(DVdate(i)("Intime")).ToString("yyyy-MM-dd") <> "1900-01-01" Then
-                                                        ExportName = CDate(DVdate(i)(SeperatorArray(j))).ToString("yyyy-MM-dd").Replace(",", " ")
+                                                        ExportLine = CDate(DVdate(i)(ColumnNames(j))).ToString("yyyy-MM-dd").Replace(",", " ")
                                                     End If
                                                 Else
-                                                    ExportName = ExportName & Seprator & CDate(DVdate(i)(SeperatorArray(j))).ToString("yyyy-MM-dd").Replace(",", " ")
+                                                    ExportLine = ExportLine & Seprator & CDate(DVdate(i)(ColumnNames(j))).ToString("yyyy-MM-dd").Replace(",", " ")
                                                 End If
-                                            ElseIf SeperatorArray(j) = "OutDateTime" Then
+                                            ElseIf ColumnNames(j) = "OutDateTime" Then
 
                                                 If j = 0 Then
                                                     If CDate(DVdate(i)("OutTime")).ToString("yyyy-MM-dd") <> "1900-01-01" Then
-                                                        ExportName = CDate(DVdate(i)(SeperatorArray(j))).ToString("yyyy-MM-dd HH:mm").Replace(",", " ")
+                                                        ExportLine = CDate(DVdate(i)(ColumnNames(j))).ToString("yyyy-MM-dd HH:mm").Replace(",", " ")
                                                     End If
                                                 Else
-                                                    ExportName = ExportName & Seprator & CDate(DVdate(i)(SeperatorArray(j))).ToString("yyyy-MM-dd HH:mm").Replace(",", " ")
+                                                    ExportLine = ExportLine & Seprator & CDate(DVdate(i)(ColumnNames(j))).ToString("yyyy-MM-dd HH:mm").Replace(",", " ")
                                                 End If
 
-                                            ElseIf SeperatorArray(j) = "OutDate" Then
+                                            ElseIf ColumnNames(j) = "OutDate" Then
 
                                                 If j = 0 Then
                                                     If CDate(DVdate(i)("OutTime")).ToString("yyyy-MM-dd") <> "1900-01-01" Then
-                                                        ExportName = CDate(DVdate(i)(SeperatorArray(j))).ToString("yyyy-MM-dd").Replace(",", " ")
+                                                        ExportLine = CDate(DVdate(i)(ColumnNames(j))).ToString("yyyy-MM-dd").Replace(",", " ")
                                                     End If
                                                 Else
-                                                    ExportName = ExportName & Seprator & CDate(DVdate(i)(SeperatorArray(j))).ToString("yyyy-MM-dd").Replace(",", " ")
+                                                    ExportLine = ExportLine & Seprator & CDate(DVdate(i)(ColumnNames(j))).ToString("yyyy-MM-dd").Replace(",", " ")
                                                 End If
                                             Else
                                                 If j = 0 Then
-                                                    ExportName = DVdate(i)(SeperatorArray(j)).ToString().Replace(",", " ")
+                                                    ExportLine = DVdate(i)(ColumnNames(j)).ToString().Replace(",", " ")
                                                 Else
-                                                    ExportName = ExportName & Seprator & DVdate(i)(SeperatorArray(j)).ToString().Replace(",", " ")
+                                                    ExportLine = ExportLine & Seprator & DVdate(i)(ColumnNames(j)).ToString().Replace(",", " ")
                                                 End If
                                             End If
                                             j += 1
 
                                         End While
 
-                                        ExportStreamWriter.WriteLine(ExportName)
+                                        ExportStreamWriter.WriteLine(ExportLine)
 
                                         i += 1
                                     End While
@@ -1366,79 +1366,79 @@ Public Class frmWebScheduler
                                 Dim DVdate As New DataView(DVAttendance.ToTable(), "AttendanceDate =#" & ActualAttendanceDate.ToString("yyyy-MM-dd") & "# ", "", DataViewRowState.CurrentRows)
 
                                 Dim i As Integer = 0
-                                Dim EmailFormatName As String = ""
+                                Dim EmailBody As String = ""
                                 If DVdate.Count > 0 Then
-                                    EmailFormatName += "<H3 align=Center>Notification</h3>"
-                                    EmailFormatName += "<div align=Right>Printed On :" + Date.Now.ToString("dd-MMM-yyyy HH:mm") + " </div><hr>"
-                                    EmailFormatName += "<div align=Right>Attendance date : " + ActualAttendanceDate.ToString("dd-MMM-yyyy") + "</div>"
+                                    EmailBody += "<H3 align=Center>Notification</h3>"
+                                    EmailBody += "<div align=Right>Printed On :" + Date.Now.ToString("dd-MMM-yyyy HH:mm") + " </div><hr>"
+                                    EmailBody += "<div align=Right>Attendance date : " + ActualAttendanceDate.ToString("dd-MMM-yyyy") + "</div>"
                                     If IsAbsent Then
-                                        EmailFormatName += "<P> It has been observed from the Attendance Record that Follwing Employees were Absent from the duty unauthorisedly i.e. without permission on below said attendance date.   </P>"
+                                        EmailBody += "<P> It has been observed from the Attendance Record that Follwing Employees were Absent from the duty unauthorisedly i.e. without permission on below said attendance date.   </P>"
                                     Else
-                                        EmailFormatName += "<P> It has been observed from the Attendance Record that Follwing Employees were  Coming Late or Going Early from the duty unauthorisedly i.e. without permission on below said attendance date.   </P>"
+                                        EmailBody += "<P> It has been observed from the Attendance Record that Follwing Employees were  Coming Late or Going Early from the duty unauthorisedly i.e. without permission on below said attendance date.   </P>"
 
                                     End If
-                                    EmailFormatName += "<P><table border=""1"" style=""font-size: 11px; font-family: Times New Roman;"" cellspacing=""0"" cellpadding=""2"" width=""515px""> "
-                                    EmailFormatName += "<tr><td>"
-                                    EmailFormatName += "Employee Code"
-                                    EmailFormatName += "</td><td>"
-                                    EmailFormatName += "Employee Name"
-                                    EmailFormatName += "</td><td>"
-                                    EmailFormatName += "InTime"
-                                    EmailFormatName += "</td><td>"
-                                    EmailFormatName += "OutTime"
-                                    EmailFormatName += "</td><td>"
+                                    EmailBody += "<P><table border=""1"" style=""font-size: 11px; font-family: Times New Roman;"" cellspacing=""0"" cellpadding=""2"" width=""515px""> "
+                                    EmailBody += "<tr><td>"
+                                    EmailBody += "Employee Code"
+                                    EmailBody += "</td><td>"
+                                    EmailBody += "Employee Name"
+                                    EmailBody += "</td><td>"
+                                    EmailBody += "InTime"
+                                    EmailBody += "</td><td>"
+                                    EmailBody += "OutTime"
+                                    EmailBody += "</td><td>"
                                     If IsAbsent = False Then
-                                        EmailFormatName += "Late By"
-                                        EmailFormatName += "</td><td>"
-                                        EmailFormatName += "Early By"
-                                        EmailFormatName += "</td></tr>"
+                                        EmailBody += "Late By"
+                                        EmailBody += "</td><td>"
+                                        EmailBody += "Early By"
+                                        EmailBody += "</td></tr>"
                                     Else
-                                        EmailFormatName += "Status"
-                                        EmailFormatName += "</td></tr>"
+                                        EmailBody += "Status"
+                                        EmailBody += "</td></tr>"
 
                                     End If
 
                                     While (DVdate.Count > i)
 
-                                        EmailFormatName += "<tr><td>"
-                                        EmailFormatName &= DVdate(i)("EmployeeCode")
-                                        EmailFormatName += "</td><td>"
-                                        EmailFormatName &= DVdate(i)("EmployeeName")
-                                        EmailFormatName += "</td><td>"
+                                        EmailBody += "<tr><td>"
+                                        EmailBody &= DVdate(i)("EmployeeCode")
+                                        EmailBody += "</td><td>"
+                                        EmailBody &= DVdate(i)("EmployeeName")
+                                        EmailBody += "</td><td>"
 
                                         ' A time whose date is 1900-01-01 is shown as an empty
                                         ' cell.
                                         If CDate(DVdate(i)("inTime")).ToString("yyyy-MM-dd") <> "1900-01-01" Then
-                                            EmailFormatName += CDate(DVdate(i)("inTime")).ToString("HH:mm")
+                                            EmailBody += CDate(DVdate(i)("inTime")).ToString("HH:mm")
                                         Else
-                                            EmailFormatName += "&nbsp;"
+                                            EmailBody += "&nbsp;"
                                         End If
 
-                                        EmailFormatName += "</td><td>"
+                                        EmailBody += "</td><td>"
                                         If CDate(DVdate(i)("Outtime")).ToString("yyyy-MM-dd") <> "1900-01-01" Then
-                                            EmailFormatName += CDate(DVdate(i)("Outtime")).ToString("HH:mm")
+                                            EmailBody += CDate(DVdate(i)("Outtime")).ToString("HH:mm")
                                         Else
-                                            EmailFormatName += "&nbsp;"
+                                            EmailBody += "&nbsp;"
                                         End If
-                                        EmailFormatName += "</td><td>"
+                                        EmailBody += "</td><td>"
 
                                         If IsAbsent = False Then
                                             Dim objDateFormat As New Utilities.DateFormat
                                             ' LateBy and EarlyBy are integer minute counts,
                                             ' formatted for display.
-                                            EmailFormatName += objDateFormat.ConvertMinuteToProperFormat(CInt(DVdate(i)("LateBy")))
-                                            EmailFormatName += "</td><td>"
-                                            EmailFormatName += objDateFormat.ConvertMinuteToProperFormat(CInt(DVdate(i)("EarlyBy")))
-                                            EmailFormatName += "</td></tr>"
+                                            EmailBody += objDateFormat.ConvertMinuteToProperFormat(CInt(DVdate(i)("LateBy")))
+                                            EmailBody += "</td><td>"
+                                            EmailBody += objDateFormat.ConvertMinuteToProperFormat(CInt(DVdate(i)("EarlyBy")))
+                                            EmailBody += "</td></tr>"
                                         Else
-                                            EmailFormatName &= DVdate(i)("StatusCode")
-                                            EmailFormatName += "</td></tr>"
+                                            EmailBody &= DVdate(i)("StatusCode")
+                                            EmailBody += "</td></tr>"
                                         End If
                                         i += 1
 
                                     End While
 
-                                    EmailFormatName += "</table></P>"
+                                    EmailBody += "</table></P>"
 
                                     Dim Email As String
 
@@ -1451,9 +1451,9 @@ Public Class frmWebScheduler
                                             Email = arrDepartmentHeadEmailList(j).Emails
                                             ' Removes the trailing comma, leaving a
                                             ' comma-separated list of addresses.
-                                            Dim mailArray As String = Email.TrimEnd(",")
+                                            Dim mailAddresses As String = Email.TrimEnd(",")
 
-                                            If Trim(mailArray) <> "" Then
+                                            If Trim(mailAddresses) <> "" Then
                                                 If IsAbsent Then
                                                     Try
 
@@ -1461,7 +1461,7 @@ Public Class frmWebScheduler
                                                             ' The returned text is ignored and exceptions are
                                                             ' swallowed, so a failed mail does not stop the
                                                             ' others.
-                                                            MailManagement.Sendmail(mailArray, "Absentees Notification", EmailFormatName, True, False)
+                                                            MailManagement.Sendmail(mailAddresses, "Absentees Notification", EmailBody, True, False)
                                                             ' Only one pair can match, so the loop stops after
                                                             ' sending. A pair with no recipients sends nothing.
                                                             Exit For
@@ -1473,7 +1473,7 @@ Public Class frmWebScheduler
                                                 Else
                                                     Try
                                                         If Chk_SendLateEarlyNotification.Checked Then
-                                                            MailManagement.Sendmail(mailArray, "Early Going/Late Coming Notification", EmailFormatName, True, False)
+                                                            MailManagement.Sendmail(mailAddresses, "Early Going/Late Coming Notification", EmailBody, True, False)
                                                             Exit For
                                                         End If
 
@@ -1509,73 +1509,73 @@ Public Class frmWebScheduler
                             Dim DVdate As New DataView(DVMechineAttendanceLogs.ToTable(), "AttendanceDate =#" & ActualAttendanceDate.ToString("yyyy-MM-dd") & "# ", "", DataViewRowState.CurrentRows)
 
                             Dim i As Integer = 0
-                            Dim EmailFormatName As String = ""
+                            Dim EmailBody As String = ""
                             Dim Email As String = ""
 
                             While (DVdate.Count > i)
 
                                 Email = DVdate(i)("Email")
-                                EmailFormatName = ""
-                                EmailFormatName += "<H3 align=Center>Notification</h3>"
-                                EmailFormatName += "<div align=Right>Printed On :" + Date.Now.ToString("dd-MMM-yyyy HH:mm") + " </div><hr>"
-                                EmailFormatName += "<div align=Right>Attendance date : " + ActualAttendanceDate.ToString("dd-MMM-yyyy") + "</div>"
+                                EmailBody = ""
+                                EmailBody += "<H3 align=Center>Notification</h3>"
+                                EmailBody += "<div align=Right>Printed On :" + Date.Now.ToString("dd-MMM-yyyy HH:mm") + " </div><hr>"
+                                EmailBody += "<div align=Right>Attendance date : " + ActualAttendanceDate.ToString("dd-MMM-yyyy") + "</div>"
 
                                 If IsAbsent Then
-                                    EmailFormatName += "<P> " + ObjMasterSettings.MemoAbsentText + "  </P>"
+                                    EmailBody += "<P> " + ObjMasterSettings.MemoAbsentText + "  </P>"
                                 Else
-                                    EmailFormatName += "<P> " + ObjMasterSettings.MemoLateEarlyText + "  </P>"
+                                    EmailBody += "<P> " + ObjMasterSettings.MemoLateEarlyText + "  </P>"
                                 End If
-                                EmailFormatName += "<P><table border=""1"" style=""font-size: 11px; font-family: Times New Roman;"" cellspacing=""0"" cellpadding=""2"" width=""515px""> "
-                                EmailFormatName += "<tr><td>"
-                                EmailFormatName += "Employee Code"
-                                EmailFormatName += "</td><td>"
-                                EmailFormatName += "Employee Name"
-                                EmailFormatName += "</td><td>"
-                                EmailFormatName += "InTime"
-                                EmailFormatName += "</td><td>"
-                                EmailFormatName += "OutTime"
-                                EmailFormatName += "</td><td>"
+                                EmailBody += "<P><table border=""1"" style=""font-size: 11px; font-family: Times New Roman;"" cellspacing=""0"" cellpadding=""2"" width=""515px""> "
+                                EmailBody += "<tr><td>"
+                                EmailBody += "Employee Code"
+                                EmailBody += "</td><td>"
+                                EmailBody += "Employee Name"
+                                EmailBody += "</td><td>"
+                                EmailBody += "InTime"
+                                EmailBody += "</td><td>"
+                                EmailBody += "OutTime"
+                                EmailBody += "</td><td>"
                                 If IsAbsent = False Then
-                                    EmailFormatName += "Late By"
-                                    EmailFormatName += "</td><td>"
-                                    EmailFormatName += "Early By"
-                                    EmailFormatName += "</td></tr>"
+                                    EmailBody += "Late By"
+                                    EmailBody += "</td><td>"
+                                    EmailBody += "Early By"
+                                    EmailBody += "</td></tr>"
                                 Else
-                                    EmailFormatName += "Status"
-                                    EmailFormatName += "</td></tr>"
+                                    EmailBody += "Status"
+                                    EmailBody += "</td></tr>"
 
                                 End If
-                                EmailFormatName += "<tr><td>"
-                                EmailFormatName &= DVdate(i)("EmployeeCode")
-                                EmailFormatName += "</td><td>"
-                                EmailFormatName &= DVdate(i)("EmployeeName")
-                                EmailFormatName += "</td><td>"
+                                EmailBody += "<tr><td>"
+                                EmailBody &= DVdate(i)("EmployeeCode")
+                                EmailBody += "</td><td>"
+                                EmailBody &= DVdate(i)("EmployeeName")
+                                EmailBody += "</td><td>"
 
                                 If CDate(DVdate(i)("inTime")).ToString("yyyy-MM-dd") <> "1900-01-01" Then
-                                    EmailFormatName += CDate(DVdate(i)("inTime")).ToString("HH:mm")
+                                    EmailBody += CDate(DVdate(i)("inTime")).ToString("HH:mm")
                                 Else
-                                    EmailFormatName += "&nbsp;"
+                                    EmailBody += "&nbsp;"
                                 End If
 
-                                EmailFormatName += "</td><td>"
+                                EmailBody += "</td><td>"
                                 If CDate(DVdate(i)("Outtime")).ToString("yyyy-MM-dd") <> "1900-01-01" Then
-                                    EmailFormatName += CDate(DVdate(i)("Outtime")).ToString("HH:mm")
+                                    EmailBody += CDate(DVdate(i)("Outtime")).ToString("HH:mm")
                                 Else
-                                    EmailFormatName += "&nbsp;"
+                                    EmailBody += "&nbsp;"
                                 End If
-                                EmailFormatName += "</td><td>"
+                                EmailBody += "</td><td>"
 
                                 If IsAbsent = False Then
                                     Dim objDateFormat As New Utilities.DateFormat
-                                    EmailFormatName += objDateFormat.ConvertMinuteToProperFormat(CInt(DVdate(i)("LateBy")))
-                                    EmailFormatName += "</td><td>"
-                                    EmailFormatName += objDateFormat.ConvertMinuteToProperFormat(CInt(DVdate(i)("EarlyBy")))
-                                    EmailFormatName += "</td></tr>"
+                                    EmailBody += objDateFormat.ConvertMinuteToProperFormat(CInt(DVdate(i)("LateBy")))
+                                    EmailBody += "</td><td>"
+                                    EmailBody += objDateFormat.ConvertMinuteToProperFormat(CInt(DVdate(i)("EarlyBy")))
+                                    EmailBody += "</td></tr>"
                                 Else
-                                    EmailFormatName &= DVdate(i)("StatusCode")
-                                    EmailFormatName += "</td></tr>"
+                                    EmailBody &= DVdate(i)("StatusCode")
+                                    EmailBody += "</td></tr>"
                                 End If
-                                EmailFormatName += "</table></P>"
+                                EmailBody += "</table></P>"
 
                                 ' Rows without an address are skipped.
                                 If Trim(Email) <> "" Then
@@ -1583,7 +1583,7 @@ Public Class frmWebScheduler
                                     If IsAbsent Then
                                         Try
                                             If chk_AbsenteeMailForEmployee.Checked Then
-                                                MailManagement.Sendmail(Email, ObjMasterSettings.MemoAbsentSubject, EmailFormatName, True, False)
+                                                MailManagement.Sendmail(Email, ObjMasterSettings.MemoAbsentSubject, EmailBody, True, False)
                                             End If
                                         Catch ex As Exception
 
@@ -1591,7 +1591,7 @@ Public Class frmWebScheduler
                                     Else
                                         Try
                                             If chk_LateEarlyMailEmployee.Checked Then
-                                                MailManagement.Sendmail(Email, ObjMasterSettings.MemoLateEarlySubject, EmailFormatName, True, False)
+                                                MailManagement.Sendmail(Email, ObjMasterSettings.MemoLateEarlySubject, EmailBody, True, False)
                                             End If
                                         Catch ex As Exception
 
